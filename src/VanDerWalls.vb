@@ -25,7 +25,7 @@ ByVal critTemperature As Temperature)
     End Sub
 
     Public Function BoyleTemperature() As Temperature
-        Dim T As Double = B - A / (Temperature(0) * R(0))
+        Dim T As Double = B - A / (MyTemperature(0) * R(0))
 
         Return New Temperature(T)
 
@@ -67,7 +67,7 @@ ByVal critTemperature As Temperature)
     End Sub
     Friend Overrides Sub SolveForPressure()
         Dim Vbar As Double = MyVolume(0)(0)
-        Dim T As Double = Temperature(0)
+        Dim T As Double = MyTemperature(0)
 
 
         ' At Vbar equal to B this divides by zero.
