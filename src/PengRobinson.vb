@@ -33,7 +33,7 @@ Public NotInheritable Class PengRobinson
         getAlpha *= getAlpha
     End Function
     Friend Overrides Function getA() As Double
-        getA = 0.45724 * (R(0) * Math.Pow(MyTc(0), 2.0) / MyPc(0))
+        getA = 0.45724 * Math.Pow(R(0) * MyTc(0), 2.0) / MyPc(0)
     End Function
 
     Friend Overrides Function getB() As Double
@@ -80,12 +80,14 @@ Public NotInheritable Class PengRobinson
 
         Dim a2 As Double
         Dim a1 As Double
-        a2 = Alp - 2.0 * bet - 3.0 * Math.Pow(bet, 3.0)
+        a2 = Alp - 2.0 * bet - 3.0 * Math.Pow(bet, 2.0)
         a1 = Alp * bet - Math.Pow(bet, 2.0) - Math.Pow(bet, 3.0)
 
         Dim roots(0 To 2) As Double
-        Dim y As Double = 1.0 - bet
-        Support.Cubic(y, a2, a1, roots)
+        Dim y As Double = -(1.0 - bet)
+        Support.Cubic(y, a2, -a1, roots)
+        ' The largest real root is the vapour z; v = zRT/p.
+        MyVolume(0) = New Numerics.SI.Volume(roots.Max() * R(0) * MyTemperature(0) / MyPressure(0))
 
     End Sub
 #End Region

@@ -77,6 +77,8 @@ Public NotInheritable Class SoaveRedlichKwong
         Dim roots(0 To 2) As Double
         Dim y As Double = -1.0
         Support.Cubic(y, a1, a2, roots)
+        ' The largest real root is the vapour z; v = zRT/p.
+        MyVolume(0) = New Numerics.SI.Volume(roots.Max() * R(0) * MyTemperature(0) / MyPressure(0))
     End Sub
 
 

@@ -93,6 +93,8 @@ ByVal critTemperature As Temperature)
 
         Dim roots() As Double = {0R, 0R, 0R}
         Support.Cubic(-c1, +c2, c3, roots)
+        ' The largest real root is the vapour one; Vr is reduced by the critical volume 3b.
+        MyVolume(0) = New Volume(roots.Max() * MyVc(0))
 
 
     End Sub
