@@ -87,12 +87,7 @@ Public MustInherit Class CubicEOS
         MyPr = MyPressure / MyPc
         ' Only CurrentValue
         MyVolume(0) = volume
-        SolveForTemperature()
-        If MyTc = Numerics.SI.Temperature.Zero Then Throw New TelraRenException(My.Resources.ErrDivisionByZero, New DivideByZeroException())
-        ' Tr and Alpha come from the temperature just solved, so they must follow
-        ' SolveForTemperature.
-        MyTr = MyTemperature / MyTc
-        m_Alpha = getAlpha()
+        SettleTemperature()
     End Sub
     ''' <summary>
     ''' Protected Constructor: Has to be used only by inherited eos classes.
@@ -197,6 +192,24 @@ Public MustInherit Class CubicEOS
 #End Region
 
     ''' <summary>
+    ''' SolveForTemperature reads Alpha (or √T) of the temperature that it solves for, so it is
+    ''' repeated, with Tr and Alpha following each result, until the temperature settles.
+    ''' A NaN temperature ends the loop too.
+    ''' </summary>
+    Private Sub SettleTemperature()
+        Dim previous As Double
+        Do
+            previous = MyTemperature(0)
+            SolveForTemperature()
+            If MyTc = Numerics.SI.Temperature.Zero Then Throw New TelraRenException(My.Resources.ErrDivisionByZero, New DivideByZeroException())
+            ' Tr and Alpha come from the temperature just solved, so they must follow
+            ' SolveForTemperature.
+            MyTr = MyTemperature / MyTc
+            m_Alpha = getAlpha()
+        Loop While Math.Abs(MyTemperature(0) - previous) > 0.000001
+    End Sub
+
+    ''' <summary>
     ''' Gets Current Temperature.
     ''' </summary>
     ''' <returns>The Temperature</returns>
@@ -269,10 +282,7 @@ Public MustInherit Class CubicEOS
             ElseIf activeConstraint = Constraint.Isochoric Then
                 ' Isochoric keeps volume: temperature is solved from the new pressure, then Tr and
                 ' Alpha follow from it.
-                SolveForTemperature()
-                If MyTc = Numerics.SI.Temperature.Zero Then Throw New TelraRenException(My.Resources.ErrDivisionByZero, New DivideByZeroException())
-                MyTr = MyTemperature / MyTc
-                m_Alpha = getAlpha()
+                SettleTemperature()
             Else
                 Throw New TelraRenException(My.Resources.ErrInvalidConstraint)
             End If
@@ -313,10 +323,7 @@ Public MustInherit Class CubicEOS
                 SolveForPressure()
                 MyPr = MyPressure / MyPc
             ElseIf activeConstraint = Constraint.Isobaric Then
-                SolveForTemperature()
-                If MyTc = Numerics.SI.Temperature.Zero Then Throw New TelraRenException(My.Resources.ErrDivisionByZero, New DivideByZeroException())
-                MyTr = MyTemperature / MyTc
-                m_Alpha = getAlpha()
+                SettleTemperature()
             Else
                 Throw New TelraRenException(My.Resources.ErrInvalidConstraint)
             End If

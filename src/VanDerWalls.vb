@@ -25,7 +25,8 @@ ByVal critTemperature As Temperature)
     End Sub
 
     Public Function BoyleTemperature() As Temperature
-        Dim T As Double = B - A / (MyTemperature(0) * R(0))
+        ' The temperature at which the second virial coefficient b − a/(RT) is zero.
+        Dim T As Double = A / (R(0) * B)
 
         Return New Temperature(T)
 

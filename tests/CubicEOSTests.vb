@@ -36,6 +36,31 @@ Public Class CubicEOSTests
         Assert.Equal(Make(eos, New Pressure(6000000.0), T).Volume(0)(0), compressed.Volume(0)(0), 0.000000000001)
     End Sub
 
+    <Theory>
+    <InlineData(GetType(VanDerWalls), 355.335)>
+    <InlineData(GetType(RedlichKwong), 355.966)>
+    <InlineData(GetType(SoaveRedlichKwong), 352.294)>
+    <InlineData(GetType(PengRobinson), 357.024)>
+    Public Sub SolvesTheTemperatureFromPressureAndVolume(ByVal eos As Type, ByVal expected As Double)
+        Assert.Equal(expected, Make(eos, P, V).Temperature()(0), 0.001)
+    End Sub
+
+    <Fact>
+    Public Sub ResolvesTheTemperatureWhenPressureOrVolumeChanges()
+        Dim eos = GetType(SoaveRedlichKwong)
+        Dim pressed = Make(eos, T, V)
+        pressed.Pressure(Constraint.Isochoric) = New Pressure(6000000.0)
+        Assert.Equal(6000000.0, Make(eos, pressed.Temperature(), V).Pressure()(0), 1.0)
+        Dim expanded = Make(eos, P, V)
+        expanded.Volume(Constraint.Isobaric) = New Volume(0.0006)
+        Assert.Equal(P(0), Make(eos, expanded.Temperature(), New Volume(0.0006)).Pressure()(0), 1.0)
+    End Sub
+
+    <Fact>
+    Public Sub BoyleTemperatureIsAOverRB()
+        Assert.Equal(27.0 / 8.0 * Tc(0), New VanDerWalls(P, T, Pc, Tc).BoyleTemperature()(0), 0.000001)
+    End Sub
+
     <Fact>
     Public Sub RejectsNonPositiveInputAndConstraintsASetterDoesNotTake()
         Dim badInputs As Func(Of Object)() = {
