@@ -1,7 +1,7 @@
 <CLSCompliant(True), HideModuleName()> _
 Friend Module Support
     ''' <remarks>
-    '''  ( c(NUM.LUBOUND(c)) * x^N + ... + c(1) * x + c(0) ) = 0
+    ''' Solve:  (C3 * X^3) + (C2 * X^2) + (C1 * X) + C0
     ''' </remarks>
     Friend Function Cubic(ByVal C3 As Double, ByVal C2 As Double, ByVal C1 As Double, ByVal C0 As Double, ByRef Root As Double()) As Integer
         ' Normalises to a monic cubic. C3 = 0 yields infinities or NaN instead of an exception.
@@ -101,19 +101,19 @@ Friend Module Support
             ' radius of the trigonometric solution
             P = 2.0 * CubeRt(Math.Sqrt(Q * Q + Discriminant * Discriminant))
 
-            Dim Theta As Double = 3.14159265358979323846 / 2.0
+            Dim Theta As Double = Math.PI / 2.0
 
             If (Q <> 0.0) Then
                 Theta = Math.Atan(Discriminant / Q)
             End If
 
             ' Atan returns values in (−π/2, π/2); adding π keeps Theta in (0, π).
-            If (Theta < 0.0) Then Theta += 3.14159265358979323846 ' ]-pi/2,0[ => ]pi/2,pi[
+            If (Theta < 0.0) Then Theta += Math.PI ' ]-pi/2,0[ => ]pi/2,pi[
 
             Theta /= 3.0
             Root(0) = P * Math.Cos(Theta) - A
-            Root(1) = P * Math.Cos(Theta + (2.0 * 3.14159265358979323846 / 3.0)) - A
-            Root(2) = P * Math.Cos(Theta + (4.0 * 3.14159265358979323846 / 3.0)) - A
+            Root(1) = P * Math.Cos(Theta + (2.0 * Math.PI / 3.0)) - A
+            Root(2) = P * Math.Cos(Theta + (4.0 * Math.PI / 3.0)) - A
 
             ' Only the three-root case is sorted ascending; otherwise Root(0) is the single root.
             Array.Sort(Root)
