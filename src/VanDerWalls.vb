@@ -60,10 +60,10 @@ ByVal critTemperature As Temperature)
         Dim Vbar As Double = MyVolume(0)(0)
         Dim P As Double = MyPressure(0)
 
-        Dim newa1 = A / Vbar ^ 2R
+        Dim attraction = A / Vbar ^ 2R
         ' T = (P + a/V^2)(V - b)/R; a volume at or below b gives zero or negative temperature.
-        Dim Temp = (P + newa1) * (Vbar - B) / R(0)
-        MyTemperature = New Temperature(Temp)
+        Dim T = (P + attraction) * (Vbar - B) / R(0)
+        MyTemperature = New Temperature(T)
 
     End Sub
     Friend Overrides Sub SolveForPressure()
@@ -72,12 +72,12 @@ ByVal critTemperature As Temperature)
 
 
         ' At Vbar equal to B this divides by zero.
-        Dim newb1 = R(0) * T / (Vbar - B)
+        Dim repulsion = R(0) * T / (Vbar - B)
 
 
-        Dim Pv = newb1 - A / Vbar ^ 2R
+        Dim P = repulsion - A / Vbar ^ 2R
 
-        MyPressure = New Pressure(Pv)
+        MyPressure = New Pressure(P)
 
     End Sub
 
@@ -88,12 +88,12 @@ ByVal critTemperature As Temperature)
 
 
         ' Coefficients of the reduced cubic Vr^3 - (1/3 + 8Tr/3Pr)Vr^2 + (3/Pr)Vr - 1/Pr = 0.
-        Dim c3 As Double = -1 / Pr
-        Dim c2 As Double = 3 / Pr
-        Dim c1 As Double = 1 / 3 + 8 / 3 * (Tr / Pr)
+        Dim c0 As Double = -1 / Pr
+        Dim c1 As Double = 3 / Pr
+        Dim c2 As Double = 1 / 3 + 8 / 3 * (Tr / Pr)
 
         Dim roots() As Double = {0R, 0R, 0R}
-        Support.Cubic(-c1, +c2, c3, roots)
+        Support.Cubic(-c2, +c1, c0, roots)
         ' The largest real root is the vapour one; Vr is reduced by the critical volume 3b.
         MyVolume(0) = New Volume(roots.Max() * MyVc(0))
 
