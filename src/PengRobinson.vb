@@ -78,14 +78,14 @@ Public NotInheritable Class PengRobinson
         Dim bet As Double
         bet = B * MyPressure(0) / (R(0) * MyTemperature(0))
 
-        Dim a2 As Double
         Dim a1 As Double
-        a2 = Alp - 2.0 * bet - 3.0 * Math.Pow(bet, 2.0)
-        a1 = Alp * bet - Math.Pow(bet, 2.0) - Math.Pow(bet, 3.0)
+        Dim a0 As Double
+        a1 = Alp - 2.0 * bet - 3.0 * Math.Pow(bet, 2.0)
+        a0 = Alp * bet - Math.Pow(bet, 2.0) - Math.Pow(bet, 3.0)
 
         Dim roots(0 To 2) As Double
-        Dim y As Double = -(1.0 - bet)
-        Support.Cubic(y, a2, -a1, roots)
+        Dim a2 As Double = -(1.0 - bet)
+        Support.Cubic(a2, a1, -a0, roots)
         ' The largest real root is the vapour z; v = zRT/p.
         MyVolume(0) = New Numerics.SI.Volume(roots.Max() * R(0) * MyTemperature(0) / MyPressure(0))
 

@@ -75,9 +75,9 @@ Public NotInheritable Class RedlichKwong
         a1 -= 0.007506 * pr / Tr
         a1 *= pr / Tr
 
-        Dim a0c As Double = -1.0
+        Dim a2 As Double = -1.0
         Dim roots(0 To 2) As Double
-        Support.Cubic(a0c, a1, a0, roots)
+        Support.Cubic(a2, a1, a0, roots)
         ' The largest real root is the vapour z; v = zRT/p.
         MyVolume(0) = New Numerics.SI.Volume(roots.Max() * R(0) * MyTemperature(0) / MyPressure(0))
     End Sub

@@ -70,13 +70,13 @@ Public NotInheritable Class SoaveRedlichKwong
         bet = (B * MyPressure(0)) / (R(0) * MyTemperature(0))
 
         ' These are the constant term −AB and linear term A − B − B² of z³ − z² + (A − B − B²)z −
-        ' AB = 0, and y = −1 is the z² coefficient.
-        Dim a2 As Double = -Alp * bet
+        ' AB = 0, and a2 = −1 is the z² coefficient.
+        Dim a0 As Double = -Alp * bet
         Dim a1 As Double = Alp - bet - Math.Pow(bet, 2.0)
 
         Dim roots(0 To 2) As Double
-        Dim y As Double = -1.0
-        Support.Cubic(y, a1, a2, roots)
+        Dim a2 As Double = -1.0
+        Support.Cubic(a2, a1, a0, roots)
         ' The largest real root is the vapour z; v = zRT/p.
         MyVolume(0) = New Numerics.SI.Volume(roots.Max() * R(0) * MyTemperature(0) / MyPressure(0))
     End Sub
