@@ -5,15 +5,15 @@
 ''' </summary>
 Module Program
     Sub Main(ByVal args As String())
-        Dim x = Function(i As Integer) Double.Parse(args(i), CultureInfo.InvariantCulture)
-        Dim p As New Pressure(x(0)), t As New Temperature(x(1))
-        Dim pc As New Pressure(x(2)), tc As New Temperature(x(3))
+        Dim argument = Function(i As Integer) Double.Parse(args(i), CultureInfo.InvariantCulture)
+        Dim p As New Pressure(argument(0)), t As New Temperature(argument(1))
+        Dim pc As New Pressure(argument(2)), tc As New Temperature(argument(3))
         Try
             Show("IdealGas", New IdealGas(p, t).Volume()(0))
             Show("VanDerWalls", New VanDerWalls(p, t, pc, tc).Volume(0)(0))
-            Show("RedlichKwong", New RedlichKwong(p, t, pc, tc, x(4)).Volume(0)(0))
-            Show("SoaveRedlichKwong", New SoaveRedlichKwong(p, t, pc, tc, x(4)).Volume(0)(0))
-            Show("PengRobinson", New PengRobinson(p, t, pc, tc, x(4)).Volume(0)(0))
+            Show("RedlichKwong", New RedlichKwong(p, t, pc, tc, argument(4)).Volume(0)(0))
+            Show("SoaveRedlichKwong", New SoaveRedlichKwong(p, t, pc, tc, argument(4)).Volume(0)(0))
+            Show("PengRobinson", New PengRobinson(p, t, pc, tc, argument(4)).Volume(0)(0))
         Catch ex As TelraRenException
             Console.WriteLine(ex.Message)
         End Try

@@ -131,7 +131,7 @@ Public NotInheritable Class IdealGas
             ElseIf activeConstraint = Constraint.Isobaric Then
                 MyVolume = value
                 MyTemperature = SolveForTemperature()
-            ElseIf activeConstraint = (Constraint.Isochoric) Then
+            ElseIf activeConstraint = Constraint.Isochoric Then
                 ' Isochoric here keeps pressure and temperature and scales the mole count by the
                 ' volume ratio. It uses the old volume, so it must run before MyVolume is
                 ' replaced. Example: 1 mol going from 0.0224 to 0.0448 m³ becomes 2 mol.
